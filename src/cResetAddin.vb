@@ -74,8 +74,8 @@ PROC_ERR:
         goAhead = True 'Enable write here
         ' Path splits at the last backslash. For example "Software\...\Addins\X.Connect" gives the
         ' parent "Software\...\Addins" and the child "X.Connect".
-        valueToPass = Path.GetDirectoryName(fullKeyName)
-        keyToPass = Path.GetFileName(fullKeyName)
+        valueToPass = fullKeyName.Substring(0, fullKeyName.LastIndexOf("\"c))
+        keyToPass = fullKeyName.Substring(fullKeyName.LastIndexOf("\"c) + 1)
 
         ' The parent is opened writable because the deletion is made through it.
         regKey = hkeyWanted.OpenSubKey(valueToPass, goAhead)

@@ -55,6 +55,7 @@ Public Class FrmMainTests
         Assert.Contains("IsAddinDisabled: LoadBehavior: 2", boxes)
         Assert.Contains("EnableClick: Cleaning registry entries", boxes)
         Assert.Contains("DeleteKey: Checking HKEY_CURRENT_USER\" & Addins & "ElnetoSoftware.Connect: Found", boxes)
+        Assert.Contains("DeleteKey: Checking HKEY_CURRENT_USER\Software\WOW6432Node\Microsoft\Office\Outlook\Addins\ElnetoSoftware.Connect: Not found", boxes)
         Assert.Contains("SetLoadBehavior: Original LoadBehavior: 2", boxes)
         Assert.Equal("Enable: Successfully reset the add-in.  Be sure to restart Outlook.", boxes.Last())
     End Sub
