@@ -19,7 +19,7 @@ Friend Class CResetAddIn
     End Property
 
     ''' <summary>
-    ''' Removes the add-in registration keys for both ProgIds. Errors inside DeleteKey are swallowed
+    ''' Removes the add-in registration keys for both ProgIds. Errors inside DeleteKey are shown
     ''' there, so this returns True even when a key under LocalMachine could not be deleted.
     ''' </summary>
     Public Function CleanLoadBehaviors(ByVal debugWanted As Boolean) As Boolean
@@ -64,7 +64,7 @@ PROC_ERR:
     ''' parent key.
     ''' </summary>
     Private Sub DeleteKey(ByVal fullKeyName As String, ByVal hkeyWanted As RegistryKey)
-        On Error Resume Next
+        On Error GoTo err_level_1
 
         Dim keyToPass As String
         Dim valueToPass As String
@@ -83,9 +83,9 @@ PROC_ERR:
         If regKey IsNot Nothing Then
             ' "Found" means the parent key exists. The child may still be absent.
             WriteToLog("Checking " & hkeyWanted.ToString & "\" & fullKeyName & ": Found", MsgBoxStyle.OkOnly, "DeleteKey")
-            regKey.DeleteSubKeyTree(keyToPass)
-            ' DeleteSubKeyTree throws when the child is missing. That error is discarded here, so
-            ' a missing registration counts as nothing to do.
+            ' A missing child is not an error here, so a missing registration counts as nothing
+            ' to do.
+            regKey.DeleteSubKeyTree(keyToPass, False)
             Err.Clear()
             regKey.Close()
         Else
@@ -270,7 +270,7 @@ PROC_ERR:
     ''' exists.
     ''' </summary>
     Public Function SetLoadBehavior(ByVal addInName As String, ByVal newValue As Integer) As Boolean
-        On Error Resume Next
+        On Error GoTo PROC_ERR
 
         Dim name As String
         Dim regKey As RegistryKey
@@ -440,6 +440,8 @@ PROC_ERR:
                 cCount = 0
                 For idx As Integer = 0 To actualArray.GetLength(0) - 1
                     actualKey = actualArray(idx)
+                    byteArray = Nothing
+                    tempString = ""
                     byteArray = registryKey.GetValue(actualKey, "")
                     ' The first 12 bytes are skipped and the rest is decoded as UTF-16. For
                     ' example, a 40-byte value gives 28 bytes, which is 14 characters.
@@ -468,6 +470,8 @@ PROC_ERR:
                         rk = Nothing
                     End If
                 End If
+            Else
+                registryKey.Close()
             End If
         End If
 
@@ -543,9 +547,9 @@ PROC_ERR:
         lineNum = 2
         oldValue = "DisabledItems"
         lineNum = 4
-        ' DeleteSubKey fails when DisabledItems is absent or has subkeys. In that case the error
-        ' path shows a message and returns False.
-        registryKey.DeleteSubKey(oldValue)
+        ' An absent DisabledItems is nothing to do. DeleteSubKey fails when it has subkeys. In that
+        ' case the error path shows a message and returns False.
+        registryKey.DeleteSubKey(oldValue, False)
         registryKey.Flush()
         registryKey.Close()
 

@@ -41,7 +41,7 @@ Friend Class frmMain
 
 PROC_EXIT:
         resetAddin = Nothing
-        MsgBox("Successfully reset the add-in.  Be sure to restart Outlook.", vbOKOnly, "Enable")
+        If bWorked Then MsgBox("Successfully reset the add-in.  Be sure to restart Outlook.", vbOKOnly, "Enable")
         Exit Sub
 
 ' An error skips the success message and the later steps.

@@ -33,6 +33,19 @@ Public Class CResetAddInTests
         Assert.Equal(2, Registry.CurrentUser.OpenSubKey(Addins & Engine).GetValue("LoadBehavior"))
         Assert.False(Exists(Registry.LocalMachine, Addins & "Absent.Connect"))
         Assert.False(Exists(Registry.LocalMachine, "Software\WOW6432Node\Microsoft\Office\Outlook\Addins\Absent.Connect"))
+
+        ' A LocalMachine key that can't be written (its values file is here a folder) fails with the error box.
+        Dim values As String = IO.Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "LocalMachine", (Addins & Engine).ToLower().Replace("\"c, "/"c), "values.xml")
+        IO.File.Delete(values)
+        IO.Directory.CreateDirectory(values)
+        Try
+            Dim written As Boolean = True
+            Dim boxes As List(Of String) = ClosingBoxes(Sub() written = New CResetAddIn().SetLoadBehavior(Engine, 4))
+            Assert.False(written)
+            Assert.StartsWith("SetLoadBehavior: Error occurred at line 68.", Assert.Single(boxes))
+        Finally
+            IO.Directory.Delete(values)
+        End Try
     End Sub
 
     <Fact>
