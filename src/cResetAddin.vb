@@ -1,5 +1,4 @@
 Imports Microsoft.Win32
-Imports System.IO
 ''' <summary>
 ''' Resets an Outlook add-in that Outlook has switched off. Every registry path is tried in the
 ''' native view and, where the code asks for it, under WOW6432Node. Most methods catch their own
@@ -66,27 +65,24 @@ PROC_ERR:
     Private Sub DeleteKey(ByVal fullKeyName As String, ByVal hkeyWanted As RegistryKey)
         On Error GoTo err_level_1
 
-        Dim keyToPass As String
-        Dim valueToPass As String
-        Dim goAhead As Boolean
+        Dim subKeyName As String
+        Dim parentKeyName As String
         Dim regKey As RegistryKey
 
-        goAhead = True 'Enable write here
         ' Path splits at the last backslash. For example "Software\...\Addins\X.Connect" gives the
         ' parent "Software\...\Addins" and the child "X.Connect".
-        valueToPass = fullKeyName.Substring(0, fullKeyName.LastIndexOf("\"c))
-        keyToPass = fullKeyName.Substring(fullKeyName.LastIndexOf("\"c) + 1)
+        parentKeyName = fullKeyName.Substring(0, fullKeyName.LastIndexOf("\"c))
+        subKeyName = fullKeyName.Substring(fullKeyName.LastIndexOf("\"c) + 1)
 
         ' The parent is opened writable because the deletion is made through it.
-        regKey = hkeyWanted.OpenSubKey(valueToPass, goAhead)
+        regKey = hkeyWanted.OpenSubKey(parentKeyName, True)
 
         If regKey IsNot Nothing Then
             ' "Found" means the parent key exists. The child may still be absent.
             WriteToLog("Checking " & hkeyWanted.ToString & "\" & fullKeyName & ": Found", MsgBoxStyle.OkOnly, "DeleteKey")
             ' A missing child is not an error here, so a missing registration counts as nothing
             ' to do.
-            regKey.DeleteSubKeyTree(keyToPass, False)
-            Err.Clear()
+            regKey.DeleteSubKeyTree(subKeyName, False)
             regKey.Close()
         Else
             WriteToLog("Checking " & hkeyWanted.ToString & "\" & fullKeyName & ": Not found", MsgBoxStyle.OkOnly, "DeleteKey")
