@@ -417,13 +417,12 @@ PROC_ERR:
 
         Dim isValueFound As Boolean
         Dim registryKey As RegistryKey
-        Dim actualArray As String()
-        Dim actualKey As String
+        Dim valueNames As String()
+        Dim valueName As String
         Dim byteArray As Byte()
         Dim tempString As String
         Dim cTotal As Integer
         Dim cCount As Integer
-        Dim sLast As String
         Dim rk As RegistryKey
 
         registryKey = Registry.CurrentUser.OpenSubKey(keyPath & "\DisabledItems", True)
@@ -432,13 +431,13 @@ PROC_ERR:
             ' removed afterwards.
             cTotal = registryKey.ValueCount
             If registryKey.ValueCount > 0 Then
-                actualArray = registryKey.GetValueNames()
+                valueNames = registryKey.GetValueNames()
                 cCount = 0
-                For idx As Integer = 0 To actualArray.GetLength(0) - 1
-                    actualKey = actualArray(idx)
+                For idx As Integer = 0 To valueNames.GetLength(0) - 1
+                    valueName = valueNames(idx)
                     byteArray = Nothing
                     tempString = ""
-                    byteArray = registryKey.GetValue(actualKey, "")
+                    byteArray = registryKey.GetValue(valueName, "")
                     ' The first 12 bytes are skipped and the rest is decoded as UTF-16. For
                     ' example, a 40-byte value gives 28 bytes, which is 14 characters.
                     tempString = System.Text.Encoding.Unicode.GetString(byteArray, 12, byteArray.GetLength(0) - 12)
@@ -446,8 +445,7 @@ PROC_ERR:
                         ' Contains is case-sensitive, so only the lowercase spelling matches.
                         If tempString.Contains("elneto") = True Then
                             cCount += 1
-                            sLast = tempString
-                            registryKey.DeleteValue(actualKey)
+                            registryKey.DeleteValue(valueName)
                         End If
                     End If
                 Next
