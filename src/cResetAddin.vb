@@ -376,31 +376,30 @@ PROC_ERR:
         On Error Resume Next
 
         Dim fullKeyName As String
-        Dim functionSuccess As Boolean
 
         fullKeyName = "Software\Microsoft\Office\11.0\Outlook\Resiliency"
-        functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+        Call DeleteSpecificResiliencyValue(fullKeyName)
         fullKeyName = "Software\Microsoft\Office\12.0\Outlook\Resiliency"
-        functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+        Call DeleteSpecificResiliencyValue(fullKeyName)
         fullKeyName = "Software\Microsoft\Office\14.0\Outlook\Resiliency"
-        functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+        Call DeleteSpecificResiliencyValue(fullKeyName)
         fullKeyName = "Software\Microsoft\Office\15.0\Outlook\Resiliency"
-        functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+        Call DeleteSpecificResiliencyValue(fullKeyName)
         fullKeyName = "Software\Microsoft\Office\16.0\Outlook\Resiliency"
-        functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+        Call DeleteSpecificResiliencyValue(fullKeyName)
 
         ' WOW6432Node is only visited when this process is 64-bit.
         If IntPtr.Size = 8 Then
             fullKeyName = "Software\WOW6432Node\Microsoft\Office\11.0\Outlook\Resiliency"
-            functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+            Call DeleteSpecificResiliencyValue(fullKeyName)
             fullKeyName = "Software\WOW6432Node\Microsoft\Office\12.0\Outlook\Resiliency"
-            functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+            Call DeleteSpecificResiliencyValue(fullKeyName)
             fullKeyName = "Software\WOW6432Node\Microsoft\Office\14.0\Outlook\Resiliency"
-            functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+            Call DeleteSpecificResiliencyValue(fullKeyName)
             fullKeyName = "Software\WOW6432Node\Microsoft\Office\15.0\Outlook\Resiliency"
-            functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+            Call DeleteSpecificResiliencyValue(fullKeyName)
             fullKeyName = "Software\WOW6432Node\Microsoft\Office\16.0\Outlook\Resiliency"
-            functionSuccess = DeleteSpecificResiliencyValue(fullKeyName)
+            Call DeleteSpecificResiliencyValue(fullKeyName)
         End If
 
         Return True
@@ -535,15 +534,12 @@ PROC_ERR:
 
         Dim flagOK As Boolean
         Dim lineNum As Integer
-        Dim oldValue As String
 
         flagOK = False
-        lineNum = 2
-        oldValue = "DisabledItems"
         lineNum = 4
         ' An absent DisabledItems is nothing to do. DeleteSubKey fails when it has subkeys. In that
         ' case the error path shows a message and returns False.
-        registryKey.DeleteSubKey(oldValue, False)
+        registryKey.DeleteSubKey("DisabledItems", False)
         registryKey.Flush()
         registryKey.Close()
 
